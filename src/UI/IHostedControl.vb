@@ -1,0 +1,6 @@
+Namespace UI
+    Public Interface IHostedControl
+        Property HelpID As String
+        Sub ShowHelp()
+    End Interface
+End Namespace
