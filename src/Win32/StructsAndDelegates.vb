@@ -20,6 +20,24 @@ Namespace Win32
 
 #End Region
 
+#Region "SHFILEINFO structure"
+
+    ''' <summary>
+    ''' Filled by SHGetFileInfo. The strings follow the DllImport's CharSet, so both use Auto.
+    ''' </summary>
+    <StructLayout(LayoutKind.Sequential, CharSet:=CharSet.Auto)> _
+    Public Structure SHFILEINFO
+        Public hIcon As IntPtr
+        Public iIcon As Integer
+        Public dwAttributes As Integer
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=260)> _
+        Public szDisplayName As String
+        <MarshalAs(UnmanagedType.ByValTStr, SizeConst:=80)> _
+        Public szTypeName As String
+    End Structure
+
+#End Region
+
 #Region "Delegate NativeCallbackHandler"
 
     Public Delegate Function NativeCallbackHandler(ByVal handle As IntPtr, ByVal parameter As Integer) As Boolean

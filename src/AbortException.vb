@@ -1,0 +1,6 @@
+''' <summary>
+''' Thrown by ProcessWrapper.Start after KillAndThrow aborted the program it runs.
+''' </summary>
+Public Class AbortException
+    Inherits Exception
+End Class
