@@ -24,10 +24,17 @@ Public Module Dialogs
     End Sub
 
     ''' <summary>
-    ''' Reads a non-public field of Mono's message box form, such as its text or alert type.
+    ''' Answers the next message box with OK, and gives its text and alert type, read from Mono's
+    ''' message box form, once it was shown.
     ''' </summary>
-    Public Function Field(ByVal f As Form, ByVal name As String) As String
-        Return f.GetType.GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f).ToString
+    Public Function AnswerMessageBox() As String()
+        Dim shown(1) As String
+        Answer(Sub(f)
+                   Dim flags = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+                   shown(0) = f.GetType.GetField("msgbox_text", flags).GetValue(f).ToString
+                   shown(1) = f.GetType.GetField("alert_type", flags).GetValue(f).ToString
+               End Sub)
+        Return shown
     End Function
 
     Public Function Find(Of T As Control)(ByVal parent As Control, ByVal text As String) As T

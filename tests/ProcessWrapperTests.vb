@@ -40,18 +40,14 @@ Public Class ProcessWrapperTests
 
     <Fact>
     Public Sub Start_OfAMissingFile_ShowsTheErrorAndReturns()
-        Dim text As String = Nothing, icon As String = Nothing
-        Dialogs.Answer(Sub(f)
-                           text = Dialogs.Field(f, "msgbox_text")
-                           icon = Dialogs.Field(f, "alert_type")
-                       End Sub)
+        Dim shown = Dialogs.AnswerMessageBox()
         Using p As New ProcessWrapper()
             p.File = Path.Combine(Dir, "missing")
             p.Wait = True
             p.Start()
-            Assert.StartsWith(p.ToString & vbCrLf & vbCrLf, text)
-            Assert.Contains("Exception", text)
-            Assert.Equal("Error", icon)
+            Assert.StartsWith(p.ToString & vbCrLf & vbCrLf, shown(0))
+            Assert.Contains("Exception", shown(0))
+            Assert.Equal("Error", shown(1))
         End Using
     End Sub
 

@@ -165,14 +165,10 @@ Public Class UITests
 
     <Fact>
     Public Sub Msg_ShowsTheTextWithItsIcon()
-        Dim text As String = Nothing, icon As String = Nothing
-        Dialogs.Answer(Sub(f)
-                           text = Dialogs.Field(f, "msgbox_text")
-                           icon = Dialogs.Field(f, "alert_type")
-                       End Sub)
+        Dim shown = Dialogs.AnswerMessageBox()
         Msg.Show("Disk is full", MsgIcon.Warning)
-        Assert.Equal("Disk is full", text)
-        Assert.Equal("Warning", icon)
+        Assert.Equal("Disk is full", shown(0))
+        Assert.Equal("Warning", shown(1))
     End Sub
 
     <Fact>

@@ -21,14 +21,9 @@ Namespace ComponentModel
         ''' Returns the DisplayInfo text of an enum value, or the member's own name where it has none.
         ''' </summary>
         Public Shared Function GetValueForEnum(Of T)(ByVal value As T) As String
-            Dim name As String = value.ToString
-            Dim field = GetType(T).GetField(name)
-            If Not field Is Nothing Then
-                For Each a As DisplayInfoAttribute In field.GetCustomAttributes(GetType(DisplayInfoAttribute), False)
-                    Return a.Text
-                Next
-            End If
-            Return name
+            Dim info = CType(Attribute.GetCustomAttribute(GetType(T).GetField(value.ToString), GetType(DisplayInfoAttribute)), DisplayInfoAttribute)
+            If info Is Nothing Then Return value.ToString
+            Return info.Text
         End Function
     End Class
 End Namespace

@@ -62,7 +62,7 @@ int GetVolumeInformation(const char *root, char *name, int nameSize, int *serial
 void *SHGetFileInfo(const char *path, int attributes, SHFILEINFO *info, int size, int flags)
 {
     struct stat s;
-    if (stat(path, &s) != 0 || size < (int)sizeof(SHFILEINFO))
+    if (stat(path, &s) != 0)
         return 0;
     if (flags & SHGFI_ICON) {
         info->iIcon = S_ISDIR(s.st_mode) ? 1 : (s.st_mode & S_IXUSR) ? 2 : 3;
