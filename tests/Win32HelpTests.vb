@@ -1,4 +1,5 @@
 Imports System.Net.NetworkInformation
+Imports System.Runtime.InteropServices
 Imports Teldelix.Win32
 
 ''' <summary>
@@ -30,5 +31,19 @@ Public Class Win32HelpTests
     Public Sub IsConnectedToInternet_FollowsTheNetworkInterfaces()
         Dim up = NetworkInterface.GetAllNetworkInterfaces.Any(Function(n) n.NetworkInterfaceType <> NetworkInterfaceType.Loopback AndAlso n.OperationalStatus = OperationalStatus.Up)
         Assert.Equal(up, Win32Help.IsConnectedToInternet)
+    End Sub
+    <Fact>
+    Public Sub NMLVCUSTOMDRAW_ReadsTheDrawStageAndDcOfANativeNotification()
+        ' Natively NMHDR holds two pointer-sized fields and the code, so the draw stage follows at
+        ' three pointers and the device context at four.
+        Dim size = Marshal.SizeOf(GetType(NMLVCUSTOMDRAW))
+        Dim native = Marshal.AllocHGlobal(size)
+        Marshal.Copy(New Byte(size - 1) {}, 0, native, size)
+        Marshal.WriteInt32(native, 3 * IntPtr.Size, 1)
+        Marshal.WriteIntPtr(native, 4 * IntPtr.Size, New IntPtr(&H1234))
+        Dim cd = CType(Marshal.PtrToStructure(native, GetType(NMLVCUSTOMDRAW)), NMLVCUSTOMDRAW)
+        Marshal.FreeHGlobal(native)
+        Assert.Equal(New IntPtr(1), cd.nmcd.dwDrawStage)
+        Assert.Equal(New IntPtr(&H1234), cd.nmcd.hdc)
     End Sub
 End Class

@@ -6,6 +6,7 @@ Namespace UI
         ' Measures each header's text in the list's own font.
         Dim g As Graphics = lv.CreateGraphics
         Dim size As SizeF = g.MeasureString(c.Text, lv.Font)
+        g.Dispose()
         c.AutoResize(ColumnHeaderAutoResizeStyle.ColumnContent)
         ' Content can be narrower than the header. The 10 pixels of padding keep the header text
         ' from being cut off.

@@ -9,10 +9,11 @@ Namespace UI
 #Region "New Methods"
 
     Public Overrides Function EditValue(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal provider As System.IServiceProvider, ByVal value As Object) As Object
-      Dim ofd As New OpenFileDialog()
-      If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
-        Return ofd.FileName
-      End If
+      Using ofd As New OpenFileDialog()
+        If ofd.ShowDialog() = Windows.Forms.DialogResult.OK Then
+          Return ofd.FileName
+        End If
+      End Using
       ' On cancel the incoming value is returned, so the property is left unchanged.
       Return value
     End Function

@@ -9,13 +9,14 @@ Namespace UI
 #Region "New Methods"
 
     Public Overrides Function EditValue(ByVal context As System.ComponentModel.ITypeDescriptorContext, ByVal provider As System.IServiceProvider, ByVal value As Object) As Object
-      Dim sef As New StringEditorForm
-      ' A value of Nothing converts to Nothing and starts the box empty.
-      sef.tb.Text = CType(value, String)
-      If sef.ShowDialog = Windows.Forms.DialogResult.OK Then
-        ' Only OK writes back, after StringHelp.FixBreak. Cancel keeps the old value.
-        Return StringHelp.FixBreak(sef.tb.Text)
-      End If
+      Using sef As New StringEditorForm
+        ' A value of Nothing converts to Nothing and starts the box empty.
+        sef.tb.Text = CType(value, String)
+        If sef.ShowDialog = Windows.Forms.DialogResult.OK Then
+          ' Only OK writes back, after StringHelp.FixBreak. Cancel keeps the old value.
+          Return StringHelp.FixBreak(sef.tb.Text)
+        End If
+      End Using
       Return value
     End Function
 

@@ -45,8 +45,8 @@ Namespace Win32
 #End Region
 
     Public Structure NMHDR
-        Public hwndFrom As System.Int32
-        Public idFrom As System.Int32
+        Public hwndFrom As IntPtr
+        Public idFrom As IntPtr
         Public code As System.Int32
     End Structure
 
