@@ -78,11 +78,11 @@ Public Class NativeFunctions
   ''' stops the enumeration.
   ''' </summary>
   <DllImport("user32.dll", EntryPoint:="EnumWindows")> _
-  Public Shared Function EnumWindows(ByVal ewp As Teldelix.Win32.NativeCallbackHandler, ByVal ByVallParam As IntPtr) As Boolean
+  Public Shared Function EnumWindows(ByVal ewp As Teldelix.Win32.NativeCallbackHandler, ByVal lParam As IntPtr) As Boolean
   End Function
 
   <DllImport("user32.dll", EntryPoint:="EnumChildWindows")> _
-  Public Shared Function EnumChildWindows(ByVal hwndParent As IntPtr, ByVal ByVallpEnumProc As Teldelix.Win32.NativeCallbackHandler, ByVal parameter As IntPtr) As Boolean
+  Public Shared Function EnumChildWindows(ByVal hwndParent As IntPtr, ByVal lpEnumProc As Teldelix.Win32.NativeCallbackHandler, ByVal parameter As IntPtr) As Boolean
   End Function
 
   ''' <summary>
