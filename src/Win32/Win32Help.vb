@@ -64,8 +64,8 @@ Namespace Win32
             ' Each buffer's Capacity is passed as its length, bounding what the native call may
             ' write.
             Dim VolumeName As New Text.StringBuilder(256)
-            Dim VolumeSerialNumber As New Text.StringBuilder(256)
-            Win32.NativeFunctions.GetVolumeInformation(rootDirectory, VolumeName, VolumeName.Capacity, Nothing, Nothing, Nothing, VolumeSerialNumber, VolumeSerialNumber.Capacity)
+            Dim FileSystemName As New Text.StringBuilder(256)
+            Win32.NativeFunctions.GetVolumeInformation(rootDirectory, VolumeName, VolumeName.Capacity, Nothing, Nothing, Nothing, FileSystemName, FileSystemName.Capacity)
             Return VolumeName.ToString
         End Function
 
