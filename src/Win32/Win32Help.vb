@@ -7,9 +7,8 @@ Namespace Win32
         Public Shared Function GetFreeSpaceMB(ByVal rootDir As String) As Integer
             ' Only the first output of the call is used; the other two are discarded.
             Dim dummy As Long
-            Dim zero As Long = 0L
             Dim returnvalue As Long
-            NativeFunctions.GetDiskFreeSpaceEx(rootDir, returnvalue, zero, dummy)
+            NativeFunctions.GetDiskFreeSpaceEx(rootDir, returnvalue, 0L, dummy)
             ' Bytes are divided as Double and rounded to Integer, e.g. 5,368,709,120 / 1024 / 1024
             ' = 5120.
             GetFreeSpaceMB = returnvalue / 1024 / 1024
